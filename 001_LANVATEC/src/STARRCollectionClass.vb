@@ -421,7 +421,7 @@ Public Class STARRCollectionClass
         Dim isOK As Boolean = True
 
         ' Validate Submitting Entity Code
-        _Errors.Concat(STARRTools.ValidateField("SubmittingEntityCode", _SubmittingEntityCode, True, "", 0, False, False, 5, 5))
+        _Errors.AddRange(STARRTools.ValidateField("SubmittingEntityCode", _SubmittingEntityCode, True, "", 0, False, False, 5, 5))
         RaiseEvent TotalErrorCount(ErrorCount)
 
         ' Build the STARR object
@@ -546,29 +546,29 @@ Public Class STARRCollectionClass
                         End If
 
                         ' Validate fields
-                        _Errors.Concat(STARRTools.ValidateField("LocalStudentId", studentInfo(0), True, "Student", lineNo, False, False, 20))
-                        _Errors.Concat(STARRTools.ValidateField("UIC", studentInfo(1), True, "Student", lineNo, False, False, 10, 10))
-                        _Errors.Concat(STARRTools.ValidateField("LastName", studentInfo(2), True, "Student", lineNo, False, False, 50))
-                        _Errors.Concat(STARRTools.ValidateField("FirstName", studentInfo(3), True, "Student", lineNo, False, False, 50))
-                        _Errors.Concat(STARRTools.ValidateField("MiddleName", studentInfo(4), False, "Student", lineNo, False, False, 50))
-                        _Errors.Concat(STARRTools.ValidateField("StudentSuffix", studentInfo(5), False, "Student", lineNo, False, False, 10))
-                        _Errors.Concat(STARRTools.ValidateField("DateOfBirth", studentInfo(6), True, "Student", lineNo, False, True))
-                        _Errors.Concat(STARRTools.ValidateField("MultipleBirthOrder", studentInfo(7), False, "Student", lineNo, True, False, 0, 0, 9))
-                        _Errors.Concat(STARRTools.ValidateField("Gender", studentInfo(8), True, "Student", lineNo, False, False, 0, 0, 0, STARRTools.GenderEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("LocalStudentId", studentInfo(0), True, "Student", lineNo, False, False, 20))
+                        _Errors.AddRange(STARRTools.ValidateField("UIC", studentInfo(1), True, "Student", lineNo, False, False, 10, 10))
+                        _Errors.AddRange(STARRTools.ValidateField("LastName", studentInfo(2), True, "Student", lineNo, False, False, 50))
+                        _Errors.AddRange(STARRTools.ValidateField("FirstName", studentInfo(3), True, "Student", lineNo, False, False, 50))
+                        _Errors.AddRange(STARRTools.ValidateField("MiddleName", studentInfo(4), False, "Student", lineNo, False, False, 50))
+                        _Errors.AddRange(STARRTools.ValidateField("StudentSuffix", studentInfo(5), False, "Student", lineNo, False, False, 10))
+                        _Errors.AddRange(STARRTools.ValidateField("DateOfBirth", studentInfo(6), True, "Student", lineNo, False, True))
+                        _Errors.AddRange(STARRTools.ValidateField("MultipleBirthOrder", studentInfo(7), False, "Student", lineNo, True, False, 0, 0, 9))
+                        _Errors.AddRange(STARRTools.ValidateField("Gender", studentInfo(8), True, "Student", lineNo, False, False, 0, 0, 0, STARRTools.GenderEnum))
                         ' Excluded name validation - this is because each name needs separate validations with the same error description
                         If studentInfo(9).Length > 0 Then
                             excFieldInfo = studentInfo(9).Split(InFieldDelimiter)
                             For Each f As String In excFieldInfo
-                                _Errors.Concat(STARRTools.ValidateField("PreviousLastName", f, False, "Student", lineNo, False, False, 50))
+                                _Errors.AddRange(STARRTools.ValidateField("PreviousLastName", f, False, "Student", lineNo, False, False, 50))
                             Next
                         End If
-                        _Errors.Concat(STARRTools.ValidateField("EthnicityCode", studentInfo(10), True, "Student", lineNo, False, False, 0, 0, 0, STARRTools.EthnicityCodeEnum))
-                        _Errors.Concat(STARRTools.ValidateField("RaceCode", studentInfo(11), True, "Student", lineNo, False, False, 0, 0, 0, STARRTools.RaceCodeEnum))
-                        _Errors.Concat(STARRTools.ValidateField("StateProvinceCode", studentInfo(12), False, "Student", lineNo, False, False, 0, 0, 0, STARRTools.StateProvinceCodeEnum))
-                        _Errors.Concat(STARRTools.ValidateField("CTE", studentInfo(13), False, "Student", lineNo, False, False, 0, 0, 0, STARRTools.CTEEnum))
-                        _Errors.Concat(STARRTools.ValidateField("MilitaryStatus", studentInfo(14), False, "Student", lineNo, False, False, 0, 0, 0, STARRTools.MilitaryStatusEnum))
-                        _Errors.Concat(STARRTools.ValidateField("EntryDate", studentInfo(15), True, "Student", lineNo, False, True))
-                        _Errors.Concat(STARRTools.ValidateField("CohortExclusion", studentInfo(16), False, "Student", lineNo, False, False, 0, 0, 0, STARRTools.CohortExclusionEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("EthnicityCode", studentInfo(10), True, "Student", lineNo, False, False, 0, 0, 0, STARRTools.EthnicityCodeEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("RaceCode", studentInfo(11), True, "Student", lineNo, False, False, 0, 0, 0, STARRTools.RaceCodeEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("StateProvinceCode", studentInfo(12), False, "Student", lineNo, False, False, 0, 0, 0, STARRTools.StateProvinceCodeEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("CTE", studentInfo(13), False, "Student", lineNo, False, False, 0, 0, 0, STARRTools.CTEEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("MilitaryStatus", studentInfo(14), False, "Student", lineNo, False, False, 0, 0, 0, STARRTools.MilitaryStatusEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("EntryDate", studentInfo(15), True, "Student", lineNo, False, True))
+                        _Errors.AddRange(STARRTools.ValidateField("CohortExclusion", studentInfo(16), False, "Student", lineNo, False, False, 0, 0, 0, STARRTools.CohortExclusionEnum))
 
                         ' The row is saved even when individual field checks fail; only a
                         ' field-count mismatch stops the save. Students with bad values therefore
@@ -654,16 +654,16 @@ Public Class STARRCollectionClass
                         End If
 
                         ' Validate fields
-                        _Errors.Concat(STARRTools.ValidateField("LocalStudentId", awardInfo(0), True, "Award", lineNo, False, False, 20))
-                        _Errors.Concat(STARRTools.ValidateField("AcademicAwardLevel", awardInfo(1), True, "Award", lineNo, False, False, 10, 10))
-                        _Errors.Concat(STARRTools.ValidateField("AcademicAwardDate", awardInfo(2), True, "Award", lineNo, False, True))
-                        _Errors.Concat(STARRTools.ValidateField("AcademicAwardTitle", awardInfo(3), True, "Award", lineNo, False, False, 80))
-                        _Errors.Concat(STARRTools.ValidateField("DegreeCIPCode", awardInfo(4), False, "Award", lineNo, False, False, 7))
+                        _Errors.AddRange(STARRTools.ValidateField("LocalStudentId", awardInfo(0), True, "Award", lineNo, False, False, 20))
+                        _Errors.AddRange(STARRTools.ValidateField("AcademicAwardLevel", awardInfo(1), True, "Award", lineNo, False, False, 10, 10))
+                        _Errors.AddRange(STARRTools.ValidateField("AcademicAwardDate", awardInfo(2), True, "Award", lineNo, False, True))
+                        _Errors.AddRange(STARRTools.ValidateField("AcademicAwardTitle", awardInfo(3), True, "Award", lineNo, False, False, 80))
+                        _Errors.AddRange(STARRTools.ValidateField("DegreeCIPCode", awardInfo(4), False, "Award", lineNo, False, False, 7))
                         ' Validate excluded fields
                         If awardInfo(4).Length > 0 Then
                             excFieldInfo = awardInfo(4).Split(InFieldDelimiter)
                             For Each f As String In excFieldInfo
-                                _Errors.Concat(STARRTools.ValidateField("DegreeCIPCode", f, True, "Award", lineNo, False, False, 7))
+                                _Errors.AddRange(STARRTools.ValidateField("DegreeCIPCode", f, True, "Award", lineNo, False, False, 7))
                             Next
                         End If
 
@@ -742,12 +742,12 @@ Public Class STARRCollectionClass
                             RaiseEvent TotalErrorCount(ErrorCount)
                         End If
                         ' Validate fields
-                        _Errors.Concat(STARRTools.ValidateField("LocalStudentId", sessionInfo(0), True, "Session", lineNo, False, False, 20))
-                        _Errors.Concat(STARRTools.ValidateField("SessionStartDate", sessionInfo(1), True, "Session", lineNo, False, True))
-                        _Errors.Concat(STARRTools.ValidateField("SessionEndDate", sessionInfo(2), True, "Session", lineNo, False, True))
-                        _Errors.Concat(STARRTools.ValidateField("SessionName", sessionInfo(3), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.SessionNameEnum))
-                        _Errors.Concat(STARRTools.ValidateField("SessionType", sessionInfo(4), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.SessionTypeEnum))
-                        _Errors.Concat(STARRTools.ValidateField("ResidencyStatusCode", sessionInfo(5), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.ResidencyStatusCodeEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("LocalStudentId", sessionInfo(0), True, "Session", lineNo, False, False, 20))
+                        _Errors.AddRange(STARRTools.ValidateField("SessionStartDate", sessionInfo(1), True, "Session", lineNo, False, True))
+                        _Errors.AddRange(STARRTools.ValidateField("SessionEndDate", sessionInfo(2), True, "Session", lineNo, False, True))
+                        _Errors.AddRange(STARRTools.ValidateField("SessionName", sessionInfo(3), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.SessionNameEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("SessionType", sessionInfo(4), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.SessionTypeEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("ResidencyStatusCode", sessionInfo(5), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.ResidencyStatusCodeEnum))
                         If sessionInfo(6).Length > 0 Then
                             ' SpecialPopulations values are separated by ";", not
                             ' InFieldDelimiter. Eight or more values, for example
@@ -757,17 +757,17 @@ Public Class STARRCollectionClass
                                 RaiseEvent TotalErrorCount(ErrorCount)
                             End If
                         Else
-                            _Errors.Concat(STARRTools.ValidateField("SpecialPopulations", sessionInfo(6), False, "Session", lineNo, False, False, 0, 0, 7, STARRTools.SpecialPopulationsEnum))
+                            _Errors.AddRange(STARRTools.ValidateField("SpecialPopulations", sessionInfo(6), False, "Session", lineNo, False, False, 0, 0, 7, STARRTools.SpecialPopulationsEnum))
                         End If
-                        _Errors.Concat(STARRTools.ValidateField("PellGrant", sessionInfo(7), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.PellGrantEnum))
-                        _Errors.Concat(STARRTools.ValidateField("PrimaryAcademicLevel", sessionInfo(8), False, "Session", lineNo, False, False, 0, 0, 0, STARRTools.PrimaryAcademicLevelEnum))
-                        _Errors.Concat(STARRTools.ValidateField("DegreeOrCertificateSeekingStudent", sessionInfo(9), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.DegreeOrCertificateSeekingStudentEnum))
-                        _Errors.Concat(STARRTools.ValidateField("StudentLevel", sessionInfo(10), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.StudentLevelEnum))
-                        _Errors.Concat(STARRTools.ValidateField("EnrollmentInPostsecondaryAwardLevel", sessionInfo(11), False, "Session", lineNo, False, False, 10, 10, 0, STARRTools.EnrollmentInPostsecondaryAwardLevelEnum))
-                        _Errors.Concat(STARRTools.ValidateField("PostsecondaryEnrollmentType", sessionInfo(12), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.PostsecondaryEnrollmentTypeEnum))
-                        _Errors.Concat(STARRTools.ValidateField("HighSchoolStudent", sessionInfo(13), False, "Session", lineNo, False, False, 0, 0, 0, STARRTools.HighSchoolStudentEnum))
-                        _Errors.Concat(STARRTools.ValidateField("AcademicSessionGradePointAverage", sessionInfo(14), True, "Session", lineNo, True, False))
-                        _Errors.Concat(STARRTools.ValidateField("CumulativeGradePointAverage", sessionInfo(15), True, "Session", lineNo, True, False))
+                        _Errors.AddRange(STARRTools.ValidateField("PellGrant", sessionInfo(7), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.PellGrantEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("PrimaryAcademicLevel", sessionInfo(8), False, "Session", lineNo, False, False, 0, 0, 0, STARRTools.PrimaryAcademicLevelEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("DegreeOrCertificateSeekingStudent", sessionInfo(9), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.DegreeOrCertificateSeekingStudentEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("StudentLevel", sessionInfo(10), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.StudentLevelEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("EnrollmentInPostsecondaryAwardLevel", sessionInfo(11), False, "Session", lineNo, False, False, 10, 10, 0, STARRTools.EnrollmentInPostsecondaryAwardLevelEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("PostsecondaryEnrollmentType", sessionInfo(12), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.PostsecondaryEnrollmentTypeEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("HighSchoolStudent", sessionInfo(13), False, "Session", lineNo, False, False, 0, 0, 0, STARRTools.HighSchoolStudentEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("AcademicSessionGradePointAverage", sessionInfo(14), True, "Session", lineNo, True, False))
+                        _Errors.AddRange(STARRTools.ValidateField("CumulativeGradePointAverage", sessionInfo(15), True, "Session", lineNo, True, False))
 
                         SaveSession(cn, lineNo, sessionInfo)
                     Else
@@ -847,13 +847,13 @@ Public Class STARRCollectionClass
                             RaiseEvent TotalErrorCount(ErrorCount)
                         End If
                         ' Validate fields
-                        _Errors.Concat(STARRTools.ValidateField("LocalStudentId", ProgramInfo(0), True, "Program", lineNo, False, False, 20))
-                        _Errors.Concat(STARRTools.ValidateField("SessionStartDate", ProgramInfo(1), True, "Program", lineNo, False, True))
-                        _Errors.Concat(STARRTools.ValidateField("SessionEndDate", ProgramInfo(2), True, "Program", lineNo, False, True))
-                        _Errors.Concat(STARRTools.ValidateField("SessionName", ProgramInfo(3), True, "Program", lineNo, False, False, 0, 0, 0, STARRTools.SessionNameEnum))
-                        _Errors.Concat(STARRTools.ValidateField("ProgramCIPCode", ProgramInfo(4), False, "Program", lineNo, False, False, 7))
-                        _Errors.Concat(STARRTools.ValidateField("AcademicProgramType", ProgramInfo(5), True, "Program", lineNo, False, False, 0, 0, 0, STARRTools.AcademicProgramTypeEnum))
-                        _Errors.Concat(STARRTools.ValidateField("AcademicProgramName", ProgramInfo(6), True, "Program", lineNo, False, False, 60))
+                        _Errors.AddRange(STARRTools.ValidateField("LocalStudentId", ProgramInfo(0), True, "Program", lineNo, False, False, 20))
+                        _Errors.AddRange(STARRTools.ValidateField("SessionStartDate", ProgramInfo(1), True, "Program", lineNo, False, True))
+                        _Errors.AddRange(STARRTools.ValidateField("SessionEndDate", ProgramInfo(2), True, "Program", lineNo, False, True))
+                        _Errors.AddRange(STARRTools.ValidateField("SessionName", ProgramInfo(3), True, "Program", lineNo, False, False, 0, 0, 0, STARRTools.SessionNameEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("ProgramCIPCode", ProgramInfo(4), False, "Program", lineNo, False, False, 7))
+                        _Errors.AddRange(STARRTools.ValidateField("AcademicProgramType", ProgramInfo(5), True, "Program", lineNo, False, False, 0, 0, 0, STARRTools.AcademicProgramTypeEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("AcademicProgramName", ProgramInfo(6), True, "Program", lineNo, False, False, 60))
 
                         SaveProgram(cn, lineNo, ProgramInfo)
                     Else
@@ -926,17 +926,17 @@ Public Class STARRCollectionClass
                         End If
 
                         ' Validate fields
-                        _Errors.Concat(STARRTools.ValidateField("LocalStudentId", courseInfo(0), True, "Course", lineNo, False, False, 20))
-                        _Errors.Concat(STARRTools.ValidateField("SessionStartDate", courseInfo(1), True, "Course", lineNo, False, True))
-                        _Errors.Concat(STARRTools.ValidateField("SessionEndDate", courseInfo(2), True, "Course", lineNo, False, True))
-                        _Errors.Concat(STARRTools.ValidateField("SessionName", courseInfo(3), True, "Course", lineNo, False, False, 0, 0, 0, STARRTools.SessionNameEnum))
-                        _Errors.Concat(STARRTools.ValidateField("CourseStartDate", courseInfo(4), True, "Course", lineNo, False, True))
-                        _Errors.Concat(STARRTools.ValidateField("CourseEndDate", courseInfo(5), True, "Course", lineNo, False, True))
-                        _Errors.Concat(STARRTools.ValidateField("CourseSubjectAbbreviation", courseInfo(6), True, "Course", lineNo, False, False, 10))
-                        _Errors.Concat(STARRTools.ValidateField("CourseNumber", courseInfo(7), True, "Course", lineNo, False, False, 15))
-                        _Errors.Concat(STARRTools.ValidateField("CourseSectionNumber", courseInfo(8), False, "Course", lineNo, False, False, 15))
-                        _Errors.Concat(STARRTools.ValidateField("CourseCIPCode", courseInfo(9), False, "Course", lineNo, False, False, 7))
-                        _Errors.Concat(STARRTools.ValidateField("CourseTitle", courseInfo(10), True, "Course", lineNo, False, False, 60))
+                        _Errors.AddRange(STARRTools.ValidateField("LocalStudentId", courseInfo(0), True, "Course", lineNo, False, False, 20))
+                        _Errors.AddRange(STARRTools.ValidateField("SessionStartDate", courseInfo(1), True, "Course", lineNo, False, True))
+                        _Errors.AddRange(STARRTools.ValidateField("SessionEndDate", courseInfo(2), True, "Course", lineNo, False, True))
+                        _Errors.AddRange(STARRTools.ValidateField("SessionName", courseInfo(3), True, "Course", lineNo, False, False, 0, 0, 0, STARRTools.SessionNameEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("CourseStartDate", courseInfo(4), True, "Course", lineNo, False, True))
+                        _Errors.AddRange(STARRTools.ValidateField("CourseEndDate", courseInfo(5), True, "Course", lineNo, False, True))
+                        _Errors.AddRange(STARRTools.ValidateField("CourseSubjectAbbreviation", courseInfo(6), True, "Course", lineNo, False, False, 10))
+                        _Errors.AddRange(STARRTools.ValidateField("CourseNumber", courseInfo(7), True, "Course", lineNo, False, False, 15))
+                        _Errors.AddRange(STARRTools.ValidateField("CourseSectionNumber", courseInfo(8), False, "Course", lineNo, False, False, 15))
+                        _Errors.AddRange(STARRTools.ValidateField("CourseCIPCode", courseInfo(9), False, "Course", lineNo, False, False, 7))
+                        _Errors.AddRange(STARRTools.ValidateField("CourseTitle", courseInfo(10), True, "Course", lineNo, False, False, 60))
                         ' CourseCreditBasis is required, holds at most two comma-separated values,
                         ' and each value is checked on its own. Three values add a count error
                         ' plus a check for each value.
@@ -948,19 +948,19 @@ Public Class STARRCollectionClass
                             End If
                             ' validate each excluded CourseCreditBasis
                             For Each itm As String In excFieldInfo
-                                _Errors.Concat(STARRTools.ValidateField("CourseCreditBasis", itm, True, "Course", lineNo, False, False, 0, 0, 0, STARRTools.CourseCreditBasisEnum))
+                                _Errors.AddRange(STARRTools.ValidateField("CourseCreditBasis", itm, True, "Course", lineNo, False, False, 0, 0, 0, STARRTools.CourseCreditBasisEnum))
                             Next
                         Else
                             _Errors.Add("Course File line " & lineNo.ToString & ": Missing CourseCreditBasis")
                             RaiseEvent TotalErrorCount(ErrorCount)
                         End If
-                        _Errors.Concat(STARRTools.ValidateField("CourseCreditAttempted", courseInfo(12), True, "Course", lineNo, True))
-                        _Errors.Concat(STARRTools.ValidateField("CourseCreditEarned", courseInfo(13), True, "Course", lineNo, True))
-                        _Errors.Concat(STARRTools.ValidateField("CourseAcademicGradeStatusCode", courseInfo(14), True, "Course", lineNo, False, False, 0, 0, 0, STARRTools.CourseAcademicGradeStatusCodeEnum))
-                        _Errors.Concat(STARRTools.ValidateField("CourseAcademicGrade", courseInfo(15), False, "Course", lineNo, True))
-                        _Errors.Concat(STARRTools.ValidateField("CourseAcademicGradeScaleCode", courseInfo(16), True, "Course", lineNo, False, False, 3))
-                        _Errors.Concat(STARRTools.ValidateField("AcademicLetterGrade", courseInfo(17), False, "Course", lineNo, False, False, 10))
-                        _Errors.Concat(STARRTools.ValidateField("ContactHours", courseInfo(18), False, "Course", lineNo, True))
+                        _Errors.AddRange(STARRTools.ValidateField("CourseCreditAttempted", courseInfo(12), True, "Course", lineNo, True))
+                        _Errors.AddRange(STARRTools.ValidateField("CourseCreditEarned", courseInfo(13), True, "Course", lineNo, True))
+                        _Errors.AddRange(STARRTools.ValidateField("CourseAcademicGradeStatusCode", courseInfo(14), True, "Course", lineNo, False, False, 0, 0, 0, STARRTools.CourseAcademicGradeStatusCodeEnum))
+                        _Errors.AddRange(STARRTools.ValidateField("CourseAcademicGrade", courseInfo(15), False, "Course", lineNo, True))
+                        _Errors.AddRange(STARRTools.ValidateField("CourseAcademicGradeScaleCode", courseInfo(16), True, "Course", lineNo, False, False, 3))
+                        _Errors.AddRange(STARRTools.ValidateField("AcademicLetterGrade", courseInfo(17), False, "Course", lineNo, False, False, 10))
+                        _Errors.AddRange(STARRTools.ValidateField("ContactHours", courseInfo(18), False, "Course", lineNo, True))
 
                         SaveCourse(cn, lineNo, courseInfo)
                     Else

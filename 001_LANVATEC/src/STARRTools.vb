@@ -28,7 +28,7 @@ Public Module STARRTools
     Public ReadOnly PrimaryAcademicLevelEnum As String() = {"UG", "GR"}
     Public ReadOnly DegreeOrCertificateSeekingStudentEnum As String() = {"Y", "N"}
     Public ReadOnly StudentLevelEnum As String() = {"FR", "SO", "JR", "SR", "GR"}
-    Public ReadOnly EnrollmentInPostsecondaryAwardLevelEnum As String() = {"CERTIFICAT", "ASSOCIATES", "BACHELORS0"}
+    Public ReadOnly EnrollmentInPostsecondaryAwardLevelEnum As String() = {"AWARDLVL01", "AWARDLVL02", "AWARDLVL03"}
     Public ReadOnly PostsecondaryEnrollmentTypeEnum As String() = {"FT", "PT"}
     Public ReadOnly HighSchoolStudentEnum As String() = {"Y", "N"}
     Public ReadOnly AcademicProgramTypeEnum As String() = {"MAJ", "MIN", "CRT"}
