@@ -14,6 +14,38 @@ Public Class WindowTests
         Return form.Controls.Find(name, True)(0)
     End Function
 
+    ''' <summary>The first column of every row that sql selects from STARR.db.</summary>
+    Private Function Query(sql As String) As List(Of String)
+        Dim values As New List(Of String)
+        Using cn As New SQLiteConnection("Data Source=" & DatabaseFile)
+            cn.Open()
+            Using cmd As New SQLiteCommand(sql, cn)
+                Using dr = cmd.ExecuteReader
+                    Do While dr.Read
+                        values.Add(dr(0).ToString)
+                    Loop
+                End Using
+            End Using
+        End Using
+        Return values
+    End Function
+
+    ''' <summary>
+    ''' Starts a timer that, once an open form passes find, stops and hands that form to act. A modal
+    ''' window, or a click in the middle of a run, is reached this way from the click that opens it.
+    ''' </summary>
+    Private Shared Function WhenOpen(find As Func(Of Form, Boolean), act As Action(Of Form)) As Timer
+        Dim t As New Timer With {.Interval = 1}
+        AddHandler t.Tick, Sub()
+                               Dim found = Application.OpenForms.Cast(Of Form).FirstOrDefault(find)
+                               If found Is Nothing Then Return
+                               t.Stop()
+                               act(found)
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
     <Fact>
     Public Sub StartReadsConfigAndCreatesTablesCloseSavesAndRemovesDatabase()
         File.WriteAllText(ConfigFile, "<config><SubmittingEntityCode>99999</SubmittingEntityCode><StudentFile>s.txt</StudentFile>" &
@@ -34,18 +66,8 @@ Public Class WindowTests
             Assert.Equal(Application.StartupPath & "\2021_STARR_Schema.xsd", Box(form, "txtSchemaFile").Text)
             Assert.False(Box(form, "txtSchemaFile").Enabled)
 
-            Dim tables As New List(Of String)
-            Using cn As New SQLiteConnection("Data Source=" & DatabaseFile)
-                cn.Open()
-                Using cmd As New SQLiteCommand("SELECT name FROM sqlite_master WHERE type = 'table' AND name LIKE '%File' ORDER BY name", cn)
-                    Using dr = cmd.ExecuteReader
-                        Do While dr.Read
-                            tables.Add(dr.GetString(0))
-                        Loop
-                    End Using
-                End Using
-            End Using
-            Assert.Equal({"AwardFile", "CourseFile", "ProgramFile", "SessionFile", "StudentFile"}, tables)
+            Assert.Equal({"AwardFile", "CourseFile", "ProgramFile", "SessionFile", "StudentFile"},
+                         Query("SELECT name FROM sqlite_master WHERE type = 'table' AND name LIKE '%File' ORDER BY name"))
 
             Box(form, "txtSubmittingEntityCode").Text = "12345"
             form.Close()
@@ -80,7 +102,7 @@ Public Class WindowTests
     ''' clicks Go. The window is returned open; Close saves the settings and removes STARR.db.
     ''' </summary>
     Private Function Go(ByRef dir As String, students As String(), awards As String(), sessions As String(), programs As String(), courses As String(),
-                        Optional split As Boolean = False, Optional studentsPerFile As String = "") As Form
+                        Optional split As Boolean = False, Optional studentsPerFile As String = "", Optional outputFile As String = "out.xml") As Form
         dir = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString)
         Directory.CreateDirectory(dir)
         Dim files = {"Student", "Award", "Session", "Program", "Course"}
@@ -91,7 +113,7 @@ Public Class WindowTests
             If lines(i) IsNot Nothing Then File.WriteAllLines(Path.Combine(dir, files(i) & ".txt"), lines(i))
             Box(form, "txt" & files(i) & "File").Text = Path.Combine(dir, files(i) & ".txt")
         Next
-        Box(form, "txtOutputFile").Text = Path.Combine(dir, "out.xml")
+        Box(form, "txtOutputFile").Text = Path.Combine(dir, outputFile)
         Box(form, "txtXMLErrorFile").Text = Path.Combine(dir, "err.xml")
         Box(form, "txtErrorLog").Text = Path.Combine(dir, "error.log")
         CType(Box(form, "chkSplit"), CheckBox).Checked = split
@@ -174,6 +196,65 @@ Public Class WindowTests
         End Using
         Assert.Equal({"Can't find the specified Award file"}, File.ReadAllLines(Path.Combine(dir, "error.log")))
         Assert.False(File.Exists(Path.Combine(dir, "out.xml")))
+    End Sub
+
+    <Fact>
+    Public Sub CancelYesStopsTheRunPartWay()
+        Dim ids = Enumerable.Range(1, 3000).Select(Function(i) Student(i.ToString)).ToArray
+        Dim dir As String = ""
+        Dim caption As String = Nothing
+        ' Once the bar covers the Student box, the button is clicked and the question answered Yes.
+        Using WhenOpen(Function(f) TypeOf f Is Global.STARR2014.STARR2014 AndAlso Not Box(f, "txtStudentFile").Visible,
+                       Sub(f)
+                           caption = Box(f, "btnGo").Text
+                           Using WhenOpen(Function(m) m.Text = "Cancel",
+                                          Sub(m) m.Controls.OfType(Of Button).Single(Function(b) b.Text = "Yes").PerformClick())
+                               CType(Box(f, "btnGo"), Button).PerformClick()
+                           End Using
+                       End Sub)
+            Using form = Go(dir, ids, {}, {}, {}, {})
+                Assert.Equal("Cancel", caption)
+                Assert.Equal("Operation canceled by user.", Status(form))
+                Assert.InRange(CInt(Query("SELECT COUNT(*) FROM StudentFile")(0)), 1, ids.Length - 1)
+                form.Close()
+            End Using
+        End Using
+        Assert.False(File.Exists(Path.Combine(dir, "out.xml")))
+        Assert.False(File.Exists(Path.Combine(dir, "err.xml")))
+    End Sub
+
+    <Fact>
+    Public Sub HelpAboutShowsTitleAndVersionAndOkClosesIt()
+        Dim shown As String = Nothing
+        Using form As New Global.STARR2014.STARR2014, about = WhenOpen(Function(f) TypeOf f Is Global.STARR2014.frmAbout,
+                                                                       Sub(f)
+                                                                           shown = f.Text & "|" & Box(f, "lblTitle").Text & "|" & Box(f, "lblVersion").Text
+                                                                           CType(Box(f, "btnOK"), Button).PerformClick()
+                                                                       End Sub)
+            form.Show()
+            CType(CType(Box(form, "MenuStrip1"), MenuStrip).Items("HelpToolStripMenuItem"), ToolStripMenuItem).DropDownItems("mnuHelpAbout").PerformClick()
+            Assert.Equal("About STARR2014|STARR2014|Version " & GetType(Global.STARR2014.STARR2014).Assembly.GetName.Version.ToString, shown)
+            Assert.Empty(Application.OpenForms.OfType(Of Global.STARR2014.frmAbout))
+            form.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SystemErrorShowsTheExceptionAndCloseCopiesIt()
+        Dim details As String = Nothing
+        Dim dir As String = ""
+        Using sysErr = WhenOpen(Function(f) TypeOf f Is Global.STARR2014.frmSysErr,
+                                Sub(f)
+                                    details = Box(f, "txtError").Text
+                                    CType(Box(f, "btnClose"), Button).PerformClick()
+                                End Sub),
+              form = Go(dir, {Student("1")}, {}, {Session("1")}, {}, {Course("1")}, outputFile:=Path.Combine("missing", "out.xml"))
+            form.Close()
+        End Using
+        Assert.Contains("Function: LoadObject", details)
+        Assert.Contains("System.IO.DirectoryNotFoundException", details)
+        Assert.Empty(Application.OpenForms.OfType(Of Global.STARR2014.frmSysErr))
+        Assert.Equal(details, Clipboard.GetText)
     End Sub
 
 End Class
