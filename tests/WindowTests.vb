@@ -165,6 +165,15 @@ Public Class WindowTests
         Assert.Equal({"3", "4"}, StudentIds(Path.Combine(dir, "out-2.xml")))
         Assert.Equal({"5"}, StudentIds(Path.Combine(dir, "out-3.xml")))
         Assert.False(File.Exists(Path.Combine(dir, "out-4.xml")))
+
+        ' A student rejected where a file would end still lets the next file begin.
+        Using form = Go(dir, ids.Select(Function(i) Student(i, If(i = "2", "Q", "F"))).ToArray, {}, ids.Select(Function(i) Session(i)).ToArray, {},
+                        ids.Select(Function(i) Course(i)).ToArray, True, "2")
+            form.Close()
+        End Using
+        Assert.Equal({"1", "3"}, StudentIds(Path.Combine(dir, "out-1.xml")))
+        Assert.Equal({"4", "5"}, StudentIds(Path.Combine(dir, "out-2.xml")))
+        Assert.False(File.Exists(Path.Combine(dir, "out-3.xml")))
     End Sub
 
     <Fact>

@@ -263,10 +263,11 @@ Public Class STARRCollectionClass
                                 sw.Write(el.SelectSingleNode("descendant::Student").OuterXml)
                                 ' fileCnt counts every student read since the last split file was
                                 ' closed, rejected ones included, and the file is ended only here
-                                ' on a valid student. When every student is valid and
-                                ' StudentsPerFile is 5000, 12000 students give -1 (5000), -2
-                                ' (5000) and -3 (2000).
-                                If OutputFileSplit And fileCnt = StudentsPerFile Then
+                                ' on a valid student, so it is ended on the first valid student
+                                ' once fileCnt has reached StudentsPerFile. When every student is
+                                ' valid and StudentsPerFile is 5000, 12000 students give -1 (5000),
+                                ' -2 (5000) and -3 (2000).
+                                If OutputFileSplit And fileCnt >= StudentsPerFile Then
                                     sw.Write(GetXMLClose)
                                     sw.Close()
                                     sw = Nothing
@@ -305,10 +306,13 @@ Public Class STARRCollectionClass
             RaiseEvent SystemError(ex, "Function: LoadObject, cnt: " & cnt.ToString & ", fileNo: " & fileNo.ToString & ", fileCnt: " & fileCnt.ToString & ", outFile: " & outFile & ", outFileTemplate: " & outFileTemplate)
             isOK = False
         Finally
-            ' This closes the valid-output writer when an exception ends the loop early. After the
-            ' normal Close above, a second Close on the same writer has no effect.
+            ' This closes both writers when an exception ends the loop early. After the normal
+            ' Close above, a second Close on the same writer has no effect.
             If Not sw Is Nothing Then
                 sw.Close()
+            End If
+            If Not swErr Is Nothing Then
+                swErr.Close()
             End If
         End Try
 
@@ -750,12 +754,16 @@ Public Class STARRCollectionClass
                         _Errors.AddRange(STARRTools.ValidateField("ResidencyStatusCode", sessionInfo(5), True, "Session", lineNo, False, False, 0, 0, 0, STARRTools.ResidencyStatusCodeEnum))
                         If sessionInfo(6).Length > 0 Then
                             ' SpecialPopulations values are separated by ";", not
-                            ' InFieldDelimiter. Eight or more values, for example
-                            ' "A;B;C;D;E;F;G;H", add one error for the whole field.
+                            ' InFieldDelimiter, and each is checked on its own. Eight or more
+                            ' values, for example "A;B;C;D;E;F;G;H", add one error for the
+                            ' whole field.
                             If sessionInfo(6).Split(";").Length > 7 Then
                                 _Errors.Add(sessionInfo(0) & " -The Session element 'SpecialPopulations' is invalid - The value '" & sessionInfo(6) & "' is invalid. Max occurrences of 'SpecialPopulations' elements is 7 - The Enumeration constraint failed.")
                                 RaiseEvent TotalErrorCount(ErrorCount)
                             End If
+                            For Each f As String In sessionInfo(6).Split(";")
+                                _Errors.AddRange(STARRTools.ValidateField("SpecialPopulations", f, False, "Session", lineNo, False, False, 0, 0, 0, STARRTools.SpecialPopulationsEnum))
+                            Next
                         Else
                             _Errors.AddRange(STARRTools.ValidateField("SpecialPopulations", sessionInfo(6), False, "Session", lineNo, False, False, 0, 0, 7, STARRTools.SpecialPopulationsEnum))
                         End If
@@ -1478,13 +1486,14 @@ Public Class STARRCollectionClass
 
             Dim schemaSet As New Schema.XmlSchemaSet
             ' The schema set is rebuilt from SchemaUri for every student. Any exception, such as
-            ' the schema failing to load, makes the student invalid without adding an entry to
-            ' Errors.
+            ' the schema failing to load, makes the student invalid and adds its message to Errors.
             schemaSet.Add("", SchemaUri)
             doc.Schemas.Add(schemaSet)
             doc.Validate(AddressOf ValidationEventHandler)
             v = Not _XMLValidationError
         Catch ex As Exception
+            _Errors.Add(STARR.Student.StudentDemographics.LocalStudentId & ": " & ex.Message)
+            RaiseEvent FileErrorCount("Validation", _Errors.Count - _StartErrorCount, _Errors.Count)
             v = False
         End Try
         Return v
