@@ -220,12 +220,12 @@ Public Class STARR2014
             Text = CInt((Target.Value - Target.Minimum) / (Target.Maximum - Target.Minimum) * 100).ToString() & "%"
         End If
 
-        Using g As Graphics = Target.CreateGraphics()
+        Using g As Graphics = Target.CreateGraphics(), TextBrush As New SolidBrush(TextColor)
             ' Centred text starts at half the bar width minus half the measured text width. The
             ' height is centred the same way.
             g.DrawString(Text,
                          TextFont,
-                         New SolidBrush(TextColor),
+                         TextBrush,
                          New PointF(
                              CSng(IIf(Location = ProgressBarTextLocation.Left, 5, ProgressBar1.Width / 2 - g.MeasureString(Text, TextFont).Width / 2.0F)),
                              CSng(ProgressBar1.Height / 2 - g.MeasureString(Text, TextFont).Height / 2.0F)))
@@ -246,6 +246,8 @@ Public Class STARR2014
 
         frm.txtError.Text = Details
         frm.ShowDialog()
+
+        frm.Dispose()
     End Sub
 
     Private Sub STARRConvert()
