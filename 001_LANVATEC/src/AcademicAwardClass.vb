@@ -26,16 +26,14 @@ Public Class AcademicAwardClass
     ''' <param name="doc">The XmlDocument this Element will be added to.</param>
     Function GetXML(doc As Xml.XmlDocument) As Xml.XmlElement
         Dim ret As Xml.XmlElement = doc.CreateElement("AcademicAward")
-        Dim d1 As String = AcademicAwardDate
-        Dim d2 As Date
+        Dim awardDate As String = AcademicAwardDate
         ' Text that IsDate accepts under the current culture is rewritten as yyyy-MM-dd, with any
         ' time part dropped. Anything else is written unchanged.
-        If IsDate(d1) Then
-            d2 = CDate(d1)
-            d1 = d2.ToString("yyyy-MM-dd")
+        If IsDate(awardDate) Then
+            awardDate = CDate(awardDate).ToString("yyyy-MM-dd")
         End If
         ret.AppendChild(doc.CreateElement("AcademicAwardLevel")).InnerText = AcademicAwardLevel
-        ret.AppendChild(doc.CreateElement("AcademicAwardDate")).InnerText = d1
+        ret.AppendChild(doc.CreateElement("AcademicAwardDate")).InnerText = awardDate
         ret.AppendChild(doc.CreateElement("AcademicAwardTitle")).InnerText = AcademicAwardTitle
         ' One DegreeCIPCode per entry. Unlike PreviousLastName, empty entries are not skipped
         ' here.

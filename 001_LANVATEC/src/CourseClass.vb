@@ -112,7 +112,7 @@ Public Class CourseClass
         End Get
         Set(value As String)
             ' Numeric input is formatted as "0.00##". Any other text, including empty, is stored
-            ' unchanged. GetXML reads Length, so this value must not be Nothing.
+            ' unchanged.
             If IsNumeric(value) Then value = CDec(value).ToString("0.00##")
             _CourseCreditEarned = value
         End Set
@@ -191,7 +191,6 @@ Public Class CourseClass
     End Sub
     Public Sub New(ByVal CourseStartDate As String, ByVal CourseEndDate As String, ByVal CourseSubjectAbbreviation As String, ByVal CourseNumber As String, ByVal CourseSectionNumber As String, ByVal CourseCIPCode As String, ByVal CourseTitle As String, ByVal CourseCreditAttempted As String, ByVal CourseCreditEarned As String, ByVal CourseAcademicGradeStatusCode As String, ByVal CourseAcademicGrade As String, ByVal CourseAcademicGradeScaleCode As String, ByVal AcademicLetterGrade As String, ByVal ContactHours As String)
 
-        Me.CourseSectionNumber = String.Empty
         Me.CourseStartDate = CourseStartDate
         Me.CourseEndDate = CourseEndDate
         Me.CourseSubjectAbbreviation = CourseSubjectAbbreviation
@@ -232,10 +231,8 @@ Public Class CourseClass
         For Each b As String In CourseCreditBasis
             XML.AppendChild(doc.CreateElement("CourseCreditBasis")).InnerText = b
         Next
-        ' IIf evaluates both branches and returns Object, hence ToString. Either branch yields the
-        ' same text, so the element is always written.
-        XML.AppendChild(doc.CreateElement("CourseCreditAttempted")).InnerText = IIf(CourseCreditAttempted.Length = 0, "", CourseCreditAttempted).ToString
-        XML.AppendChild(doc.CreateElement("CourseCreditEarned")).InnerText = IIf(CourseCreditEarned.Length = 0, "", CourseCreditEarned).ToString
+        XML.AppendChild(doc.CreateElement("CourseCreditAttempted")).InnerText = CourseCreditAttempted
+        XML.AppendChild(doc.CreateElement("CourseCreditEarned")).InnerText = CourseCreditEarned
         XML.AppendChild(doc.CreateElement("CourseAcademicGradeStatusCode")).InnerText = CourseAcademicGradeStatusCode
         If CourseAcademicGrade.Length > 0 Then XML.AppendChild(doc.CreateElement("CourseAcademicGrade")).InnerText = CourseAcademicGrade
         XML.AppendChild(doc.CreateElement("CourseAcademicGradeScaleCode")).InnerText = CourseAcademicGradeScaleCode

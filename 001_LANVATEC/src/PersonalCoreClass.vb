@@ -49,7 +49,7 @@ Public Class PersonalCoreClass
         End If
         ret.AppendChild(doc.CreateElement("DateOfBirth")).InnerText = DateOfBirth
         If MultipleBirthOrder.Length > 0 Then
-            ret.AppendChild(doc.CreateElement("MultipleBirthOrder")).InnerText = MultipleBirthOrder.ToString
+            ret.AppendChild(doc.CreateElement("MultipleBirthOrder")).InnerText = MultipleBirthOrder
         End If
         ret.AppendChild(doc.CreateElement("Gender")).InnerText = Gender
         ' Writes one PreviousLastName per non-empty entry, in list order. Empty entries are

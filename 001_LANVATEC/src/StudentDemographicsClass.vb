@@ -54,9 +54,7 @@ Public Class StudentDemographicsClass
         If MilitaryStatus.Length > 0 Then
             ret.AppendChild(doc.CreateElement("MilitaryStatus")).InnerText = MilitaryStatus
         End If
-        ' _CohortExclusion is the backing field of CohortExclusion, so this tests the same value
-        ' that is written.
-        If _CohortExclusion.Length > 0 Then
+        If CohortExclusion.Length > 0 Then
             ret.AppendChild(doc.CreateElement("CohortExclusion")).InnerText = CohortExclusion
         End If
         Return ret
