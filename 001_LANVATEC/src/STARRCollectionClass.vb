@@ -106,7 +106,7 @@ Public Class STARRCollectionClass
                 MainSetup()
                 ' And evaluates both sides. LoadFiles returns False only when an exception escapes
                 ' a load step, so field and link errors alone never stop the XML from being built.
-                If LoadFiles() And Not _Cancel Then
+                If LoadFiles() And Not Cancel Then
                     LoadObject()
                     If Not Cancel Then
                         RaiseEvent StatusMessage("XML file creation is complete with " & IIf(_Errors.Count = 0, "no", _Errors.Count.ToString).ToString & " validation error" & IIf(_Errors.Count = 1, "", "s").ToString & ".")
@@ -503,7 +503,7 @@ Public Class STARRCollectionClass
         Dim s As String = ""
         Dim lineNo As Integer = 0
         Dim studentInfo() As String = {}
-        Dim excFieldInfo() As String = {}
+        Dim inFieldValues() As String = {}
         Dim sr As StreamReader = Nothing
         Dim transCount As Integer = 0
         Dim trans As Data.SQLite.SQLiteTransaction = Nothing
@@ -559,10 +559,10 @@ Public Class STARRCollectionClass
                         _Errors.AddRange(STARRTools.ValidateField("DateOfBirth", studentInfo(6), True, "Student", lineNo, False, True))
                         _Errors.AddRange(STARRTools.ValidateField("MultipleBirthOrder", studentInfo(7), False, "Student", lineNo, True, False, 0, 0, 9))
                         _Errors.AddRange(STARRTools.ValidateField("Gender", studentInfo(8), True, "Student", lineNo, False, False, 0, 0, 0, STARRTools.GenderEnum))
-                        ' Excluded name validation - this is because each name needs separate validations with the same error description
+                        ' Each previous last name needs its own validation, with the same error description
                         If studentInfo(9).Length > 0 Then
-                            excFieldInfo = studentInfo(9).Split(InFieldDelimiter)
-                            For Each f As String In excFieldInfo
+                            inFieldValues = studentInfo(9).Split(InFieldDelimiter)
+                            For Each f As String In inFieldValues
                                 _Errors.AddRange(STARRTools.ValidateField("PreviousLastName", f, False, "Student", lineNo, False, False, 50))
                             Next
                         End If
@@ -617,7 +617,7 @@ Public Class STARRCollectionClass
         Dim s As String = ""
         Dim lineNo As Integer = 0
         Dim awardInfo() As String = {}
-        Dim excFieldInfo() As String = {}
+        Dim inFieldValues() As String = {}
         Dim sr As StreamReader = Nothing
         Dim transCount As Integer = 0
         Dim trans As Data.SQLite.SQLiteTransaction = Nothing
@@ -663,10 +663,10 @@ Public Class STARRCollectionClass
                         _Errors.AddRange(STARRTools.ValidateField("AcademicAwardDate", awardInfo(2), True, "Award", lineNo, False, True))
                         _Errors.AddRange(STARRTools.ValidateField("AcademicAwardTitle", awardInfo(3), True, "Award", lineNo, False, False, 80))
                         _Errors.AddRange(STARRTools.ValidateField("DegreeCIPCode", awardInfo(4), False, "Award", lineNo, False, False, 7))
-                        ' Validate excluded fields
+                        ' Validate each DegreeCIPCode value
                         If awardInfo(4).Length > 0 Then
-                            excFieldInfo = awardInfo(4).Split(InFieldDelimiter)
-                            For Each f As String In excFieldInfo
+                            inFieldValues = awardInfo(4).Split(InFieldDelimiter)
+                            For Each f As String In inFieldValues
                                 _Errors.AddRange(STARRTools.ValidateField("DegreeCIPCode", f, True, "Award", lineNo, False, False, 7))
                             Next
                         End If
@@ -706,7 +706,6 @@ Public Class STARRCollectionClass
         Dim s As String = ""
         Dim lineNo As Integer = 0
         Dim sessionInfo() As String = {}
-        Dim excFieldInfo() As String = {}
         Dim sr As StreamReader = Nothing
         Dim transCount As Integer = 0
         Dim trans As Data.SQLite.SQLiteTransaction = Nothing
@@ -897,7 +896,7 @@ Public Class STARRCollectionClass
         Dim s As String = ""
         Dim lineNo As Integer = 0
         Dim courseInfo() As String = {}
-        Dim excFieldInfo() As String = {}
+        Dim inFieldValues() As String = {}
         Dim sr As StreamReader = Nothing
         Dim transCount As Integer = 0
         Dim trans As Data.SQLite.SQLiteTransaction = Nothing
@@ -909,7 +908,7 @@ Public Class STARRCollectionClass
 
                 _StartErrorCount = _Errors.Count
 
-                sr = New StreamReader(_CourseFile)
+                sr = New StreamReader(CourseFile)
 
                 Do While Not Cancel
                     transCount = transCount + 1
@@ -949,13 +948,13 @@ Public Class STARRCollectionClass
                         ' and each value is checked on its own. Three values add a count error
                         ' plus a check for each value.
                         If courseInfo(11).Length > 0 Then
-                            excFieldInfo = courseInfo(11).Split(InFieldDelimiter)
-                            If excFieldInfo.Length > 2 Then
-                                _Errors.Add("Course File line " & lineNo.ToString & ": line has " & excFieldInfo.Length.ToString & " values (should have no more than two)")
+                            inFieldValues = courseInfo(11).Split(InFieldDelimiter)
+                            If inFieldValues.Length > 2 Then
+                                _Errors.Add("Course File line " & lineNo.ToString & ": line has " & inFieldValues.Length.ToString & " values (should have no more than two)")
                                 RaiseEvent TotalErrorCount(ErrorCount)
                             End If
-                            ' validate each excluded CourseCreditBasis
-                            For Each itm As String In excFieldInfo
+                            ' validate each CourseCreditBasis value
+                            For Each itm As String In inFieldValues
                                 _Errors.AddRange(STARRTools.ValidateField("CourseCreditBasis", itm, True, "Course", lineNo, False, False, 0, 0, 0, STARRTools.CourseCreditBasisEnum))
                             Next
                         Else
@@ -1295,7 +1294,7 @@ Public Class STARRCollectionClass
     Private Function LoadObjectStudent(LocalStudentId As String) As Boolean
         Dim isOK As Boolean = True
         Dim s As String = ""
-        Dim excFieldInfo() As String
+        Dim inFieldValues() As String
 
         Using cn As New Data.SQLite.SQLiteConnection(ConnectionString)
             cn.Open()
@@ -1306,8 +1305,8 @@ Public Class STARRCollectionClass
                 cmd.Parameters.AddWithValue("LocalStudentId", LocalStudentId)
                 Using dr As Data.SQLite.SQLiteDataReader = cmd.ExecuteReader
                     If dr.Read Then
-                        ' Get excluded fields
-                        excFieldInfo = dr("PreviousLastName").ToString.Split(InFieldDelimiter)
+                        ' Get the in-field values
+                        inFieldValues = dr("PreviousLastName").ToString.Split(InFieldDelimiter)
 
                         ' STARR.Student is replaced for each student, so GetXML serializes only
                         ' the current student. This also keeps ValidationEventHandler's label in
@@ -1318,7 +1317,7 @@ Public Class STARRCollectionClass
                             .PersonalCore = New PersonalCoreClass(dr("UIC").ToString, dr("LastName").ToString, dr("FirstName").ToString,
                                                                    dr("MiddleName").ToString, dr("StudentSuffix").ToString, dr("DateOfBirth").ToString,
                                                                    dr("MultipleBirthOrder").ToString, dr("Gender").ToString)
-                            .PersonalCore.PreviousLastName = excFieldInfo.ToList
+                            .PersonalCore.PreviousLastName = inFieldValues.ToList
                             ' Build Student Demographics
                             .StudentDemographics = New StudentDemographicsClass(dr("EntryDate").ToString, dr("LocalStudentId").ToString,
                                                                                 dr("EthnicityCode").ToString, dr("RaceCode").ToString,
@@ -1343,7 +1342,7 @@ Public Class STARRCollectionClass
 
     Private Function LoadObjectAward(LocalStudentId As String) As Boolean
         Dim isOK As Boolean = True
-        Dim excFieldInfo() As String
+        Dim inFieldValues() As String
         Dim acd As AcademicAwardClass
 
         Using cn As New Data.SQLite.SQLiteConnection(ConnectionString)
@@ -1353,11 +1352,11 @@ Public Class STARRCollectionClass
                 cmd.Parameters.AddWithValue("LocalStudentId", LocalStudentId)
                 Using dr As Data.SQLite.SQLiteDataReader = cmd.ExecuteReader
                     Do While dr.Read
-                        ' Get excluded fields
-                        excFieldInfo = dr("DegreeCIPCode").ToString.Split(InFieldDelimiter)
+                        ' Get the in-field values
+                        inFieldValues = dr("DegreeCIPCode").ToString.Split(InFieldDelimiter)
 
                         acd = New AcademicAwardClass(dr("AcademicAwardLevel").ToString, dr("AcademicAwardDate").ToString, dr("AcademicAwardTitle").ToString)
-                        acd.DegreeCIPCode = excFieldInfo.ToList
+                        acd.DegreeCIPCode = inFieldValues.ToList
                         STARR.Student.AcademicRecord.AcademicAward.Add(acd)
                     Loop
                 End Using
@@ -1433,7 +1432,7 @@ Public Class STARRCollectionClass
     Private Function LoadObjectCourse(sess As AcademicSessionClass, LocalStudentId As String, SessionStartDate As String, SessionEndDate As String, SessionName As String) As Boolean
         Dim isOK As Boolean = True
         Dim s As String = ""
-        Dim excFieldInfo() As String
+        Dim inFieldValues() As String
 
         Using cn As New Data.SQLite.SQLiteConnection(ConnectionString)
             cn.Open()
@@ -1450,8 +1449,8 @@ Public Class STARRCollectionClass
                 Using dr As Data.SQLite.SQLiteDataReader = cmd.ExecuteReader
                     Do While dr.Read
                         With dr
-                            ' Get excluded fields
-                            excFieldInfo = dr("CourseCreditBasis").ToString.Split(InFieldDelimiter)
+                            ' Get the in-field values
+                            inFieldValues = dr("CourseCreditBasis").ToString.Split(InFieldDelimiter)
 
                             Dim crs As New CourseClass(.Item("CourseStartDate").ToString, .Item("CourseEndDate").ToString,
                                               .Item("CourseSubjectAbbreviation").ToString, .Item("CourseNumber").ToString,
@@ -1461,7 +1460,7 @@ Public Class STARRCollectionClass
                                               .Item("CourseAcademicGradeStatusCode").ToString,
                                               .Item("CourseAcademicGrade").ToString, .Item("CourseAcademicGradeScaleCode").ToString,
                                               .Item("AcademicLetterGrade").ToString, .Item("ContactHours").ToString)
-                            crs.CourseCreditBasis = excFieldInfo.ToList
+                            crs.CourseCreditBasis = inFieldValues.ToList
 
                             sess.Course.Add(crs)
                         End With
